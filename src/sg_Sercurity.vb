@@ -11,21 +11,15 @@ Namespace Global.sg_Sercurity
             lang = lang_
         End Sub
 
-        ' The form itself, or its control of that name; Nothing where it has none.
-        Private Function Find(ByVal f As Form, ByVal name As String) As Control
-            Return If(name = f.Name, f, f.Controls(name))
-        End Function
-
         Public Sub aaSave_Control(ByVal f As Form)
-            o.ExecNonQuery("insert or ignore into sys_Language values (@p0, @p0, @p1, @p2)", f.Name, lang, f.Text)
-            For Each c As Control In f.Controls
+            For Each c As Control In New Control() {f}.Concat(f.Controls.Cast(Of Control))
                 o.ExecNonQuery("insert or ignore into sys_Language values (@p0, @p1, @p2, @p3)", f.Name, c.Name, lang, c.Text)
             Next
         End Sub
 
         Public Sub aaSet_Control(ByVal f As Form, ByVal lg As String)
             For Each r As DataRow In o.ExecQuery_ReturnTable("select ControlName, Caption from sys_Language where FormName = @p0 and Lang = @p1", f.Name, lg).Rows
-                Dim c As Control = Find(f, r(0))
+                Dim c As Control = If(r(0) = f.Name, f, f.Controls(r(0)))
                 If c IsNot Nothing Then c.Text = r(1)
             Next
         End Sub
