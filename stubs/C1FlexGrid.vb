@@ -76,6 +76,11 @@ Namespace C1.Win.C1FlexGrid
             If e.RowIndex >= 0 AndAlso TypeOf MyBase.Rows(e.RowIndex).DataBoundItem Is DataRowView Then MyBase.Rows(e.RowIndex).DataBoundItem.EndEdit()
         End Sub
 
+        Protected Overrides Sub OnDataBindingComplete(ByVal e As DataGridViewBindingCompleteEventArgs)
+            MyBase.OnDataBindingComplete(e)
+            If ExtendLastCol AndAlso ColumnCount > 0 Then Columns(ColumnCount - 1).AutoSizeMode = DataGridViewAutoSizeColumnMode.Fill
+        End Sub
+
         Protected Overrides Sub OnColumnWidthChanged(ByVal e As DataGridViewColumnEventArgs)
             e.Column.Tag = e.Column.Width
             MyBase.OnColumnWidthChanged(e)
