@@ -59,16 +59,16 @@ Namespace C1.Win.C1FlexGrid
         End Property
 
         ' Click comes once the mouse is up, when a tick is in the bound table.
-        Private click As EventArgs
+        Private clicked As EventArgs
         Protected Overrides Sub OnClick(ByVal e As EventArgs)
-            click = e
+            clicked = e
         End Sub
 
         Protected Overrides Sub OnMouseUp(ByVal e As MouseEventArgs)
             MyBase.OnMouseUp(e)
             If TypeOf CurrentCell Is DataGridViewCheckBoxCell Then EndEdit()
-            If click IsNot Nothing Then MyBase.OnClick(click)
-            click = Nothing
+            If clicked IsNot Nothing Then MyBase.OnClick(clicked)
+            clicked = Nothing
         End Sub
 
         Protected Overrides Sub OnCellValueChanged(ByVal e As DataGridViewCellEventArgs)
