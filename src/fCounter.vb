@@ -1,4 +1,3 @@
-Imports System.Windows.Forms.Control
 Imports sys_Utility.sys_Utility
 Public Class fCounter
     Public dtItem As DataTable
