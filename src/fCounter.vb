@@ -39,10 +39,9 @@ Public Class fCounter
         Try
             dtItem.Rows.Clear()
 
-            Dim str_Sql As String = "select * from sys_Counter"
             ' dtItem is replaced by a new table here, so the grid must be rebound below or it
             ' keeps showing the old one.
-            dtItem = sys_mCounter.o.ExecQuery_ReturnTable(str_Sql)
+            dtItem = sys_mCounter.o.ExecQuery_ReturnTable("select * from sys_Counter")
 
             g.DataSource = dtItem
             FormatGrid()
@@ -94,11 +93,9 @@ Public Class fCounter
 
     Private Sub btnF1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnF1.Click
         Try
-            Dim sFile As String
-            sFile = Me.Name & ".pdf"
             ' The path is relative to the working directory. Any failure, including a missing
             ' file, shows the not-updated message.
-            System.Diagnostics.Process.Start("Help\" & sFile)
+            System.Diagnostics.Process.Start("Help\" & Me.Name & ".pdf")
         Catch ex As Exception
             MessageBox.Show("Hướng dẫn sử dụng cho " & Me.Text & " chưa cập nhật!", "Thong Bao", MessageBoxButtons.OK, MessageBoxIcon.Information)
         End Try
@@ -106,8 +103,7 @@ Public Class fCounter
 
     Private Sub btnF11_Click(ByVal sender As Object, ByVal e As EventArgs) Handles btnF11.Click
 
-        Dim frmNN As sg_Sercurity.frmLanguage
-        frmNN = New sg_Sercurity.frmLanguage(sys_mCounter.o, Me)
+        Dim frmNN As New sg_Sercurity.frmLanguage(sys_mCounter.o, Me)
         frmNN.Show()
 
     End Sub
